@@ -99,6 +99,9 @@ Partial Public Class frmMain
         Me.HSB.SmallChange = 50
         Me.VSB.SmallChange = 50
 
+        ' Mono sizes a ToolStripTextBox by its text, which would leave the empty term box no width.
+        Me.txtFunction.TextBox.MinimumSize = Me.txtFunction.Size
+
         ' Setzt den Druckdokumentennamen.
         Me.PDocument.DocumentName = "FunctionDrawer - " & My.Resources.StandardTabText
 

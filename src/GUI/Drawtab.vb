@@ -11,6 +11,16 @@ Class DrawTab
     Private DP As Plane
     Private P As frmMain
 
+    Public Sub New(ByVal Caption As String, ByVal Width As Integer, ByVal Height As Integer, _
+                   ByVal Resolution As Integer, ByVal Parent As frmMain)
+        Me.InitializeComponent()
+        Me.Text = Caption
+        Me.P = Parent
+        Me.DP = New Plane(Height, Width)
+        Me.HResolution = Resolution
+        Me.VResolution = Resolution
+    End Sub
+
 #Region " new "
     Private OX, OY As Integer
 

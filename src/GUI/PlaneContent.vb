@@ -28,6 +28,12 @@ Class StringContent
     Private pos As COSPoint
     Private con As String
 
+    Public Sub New(ByVal Content As String, ByVal Position As COSPoint, ByVal Colour As System.Drawing.Color)
+        Me.con = Content
+        Me.pos = Position
+        Me.col = Colour
+    End Sub
+
     Property Content() As String
         Get
             Return Me.con

@@ -58,10 +58,10 @@ Public Structure NumberSet
                 RE = Ranges(I).Substring(D1 + 1, (Ranges(I).Length - 2) - D1)
 
                 If RS = "~" Then RangeStart = Double.NegativeInfinity _
-            Else : RangeStart = CDbl(RS)
+            Else RangeStart = CDbl(RS)
 
                 If RE = "~" Then RangeEnd = Double.PositiveInfinity _
-            Else : RangeEnd = CDbl(RE)
+            Else RangeEnd = CDbl(RE)
 
                 Me.ra.Add(New ValueRange(RangeStart, RangeEnd, _
                                         Ranges(I).StartsWith("["), Ranges(I).EndsWith("]")))

@@ -1,0 +1,21 @@
+Imports FunctionDrawer
+
+Public Class StartTests
+    <Fact>
+    Public Sub StartOpensOnePlaneTabWithTheStandardSetsAndWritesTheFilesAtExit()
+        Dim SetFile As String = IO.Path.Combine(Application.StartupPath, "Sets.dat")
+        Dim SettingsFile As String = IO.Path.Combine(Application.StartupPath, "settings.txt")
+        IO.File.Delete(SetFile)
+        IO.File.Delete(SettingsFile)
+        Dim Expected As String() = app.Resources.GetString("StdSets").Split(New String() {vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(L) L.Split("="c)(0)).ToArray()
+        Dim Tabs As Integer, Domains As String() = Nothing
+        UI.OnMain(Sub(F)
+                      Tabs = F.TabFrame.TabCount
+                      Domains = F.tscDomain.Items.Cast(Of Object)().Select(Function(D) D.ToString()).ToArray()
+                  End Sub)
+        Assert.Equal(1, Tabs)
+        Assert.Equal(Expected, Domains)
+        Assert.True(IO.File.Exists(SetFile))
+        Assert.True(IO.File.Exists(SettingsFile))
+    End Sub
+End Class
