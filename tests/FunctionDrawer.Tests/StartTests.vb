@@ -7,9 +7,9 @@ Public Class StartTests
         Dim SettingsFile As String = IO.Path.Combine(Application.StartupPath, "settings.txt")
         IO.File.Delete(SetFile)
         IO.File.Delete(SettingsFile)
-        Dim Expected As String() = app.Resources.GetString("StdSets").Split(New String() {vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(L) L.Split("="c)(0)).ToArray()
-        Dim Tabs As Integer, Domains As String() = Nothing
+        Dim Expected As String() = Nothing, Tabs As Integer, Domains As String() = Nothing
         UI.OnMain(Sub(F)
+                      Expected = app.Resources.GetString("StdSets").Split(New String() {vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(L) L.Split("="c)(0)).ToArray()
                       Tabs = F.TabFrame.TabCount
                       Domains = F.tscDomain.Items.Cast(Of Object)().Select(Function(D) D.ToString()).ToArray()
                   End Sub)

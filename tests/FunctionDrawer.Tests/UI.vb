@@ -69,9 +69,15 @@ Friend Module UI
         Return Found
     End Function
 
-    ''' <summary>Starts the program as app.Main does and runs Steps in its main window.</summary>
+    ''' <summary>
+    ''' Starts the program through app.Main, with a new main window as at a real start, and runs
+    ''' Steps in that window.
+    ''' </summary>
     Friend Sub OnMain(ByVal Steps As Action(Of frmMain))
-        Run(Sub() WithDialog(Of frmMain)(Sub() app.Main(New String() {}), Steps))
+        Run(Sub()
+                app.GUI = New frmMain()
+                WithDialog(Of frmMain)(Sub() app.Main(New String() {}), Steps)
+            End Sub)
     End Sub
 
     ''' <summary>The text of one of Mono's message boxes.</summary>
