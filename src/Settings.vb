@@ -33,6 +33,7 @@ Public Class Settings
 		SW.WriteLine("CrossColour=" & CrossPen.Color.ToArgb)
 		SW.WriteLine("DrawCross=" & DrawCross)
 		SW.WriteLine("UpdateURL=" & UpdateURL)
+		SW.WriteLine("AutoUpdate=" & AutoUpdate)
 
 		SW.Close()
 	End Sub
@@ -68,6 +69,8 @@ Public Class Settings
 					DrawCross = CBool(Parts(1))
 				Case "UpdateURL"
 					UpdateURL = Parts(1)
+				Case "AutoUpdate"
+					AutoUpdate = CBool(Parts(1))
 			End Select
 		End While
 		SR.Close()

@@ -40,7 +40,21 @@ Public Class app
 
 #Region "Update"
 
+    ''' <summary>
+    ''' Reads the newest version number from version.txt at the update URL and starts the update
+    ''' component when it is newer than this program. AllowReplace tells the component whether the
+    ''' program's files may be replaced now.
+    ''' </summary>
     Friend Shared Sub Update(ByVal AllowReplace As Boolean)
+        Try
+            NewestVersion = New Version(New Net.WebClient().DownloadString(Settings.UpdateURL & "version.txt").Trim())
+        Catch ex As Net.WebException
+            MessageBox.Show(My.Resources.NoInternet, "FunctionDrawer", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End Try
+        If NewestVersion > My.Application.Info.Version Then
+            Process.Start(UpdatePath & "Update.exe", String.Format(My.Resources.UpdateArgs, NewestVersion, StartupPath, AllowReplace))
+        End If
     End Sub
 
 #End Region
