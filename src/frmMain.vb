@@ -235,6 +235,9 @@ Partial Public Class frmMain
         Dim pp As New PrintPreviewDialog
         pp.Document = Me.PDocument
         pp.ShowDialog()
+        ' Mono's preview leaves its own print controller on the document; without this reset the
+        ' next Print would only preview again.
+        Me.PDocument.PrintController = New StandardPrintController
 
     End Sub
 
@@ -316,8 +319,9 @@ Partial Public Class frmMain
         ' Setzt die Scroll Bars auf die Mitte.
         Me.HSB.Value = CInt(Me.HSB.Maximum / 2)
         ' Centres the view, e.g. CInt(1129 / 2) = 564 with banker's rounding. Setting Value raises
-        ' ValueChanged, which moves the tab's DisplayPosition.
+        ' ValueChanged only when the value changes, so the tab's DisplayPosition is set here too.
         Me.VSB.Value = CInt(Me.VSB.Maximum / 2)
+        Me.SelectedTab.DisplayPosition = New Point(Me.HSB.Value, Me.VSB.Value)
 
     End Sub
 
@@ -387,8 +391,7 @@ Partial Public Class frmMain
 
     Private Sub tsbDraw_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbDraw.Click
 
-        ' Spaces are stripped only for drawing, and the history keeps the text as typed. If this
-        ' call throws, nothing after it runs, so the term is not recorded.
+        ' Spaces are stripped only for drawing, and the history keeps the text as typed.
         SelectedPlane.AddFunctionContent(txtFunction.Text.Replace(" ", ""), CType(tscDomain.SelectedItem, NumberSet), SelectedDrawColor)
 
         ' The random colour is picked after drawing, so the function just drawn uses the colour
@@ -415,7 +418,8 @@ Partial Public Class frmMain
 
     Private Sub tslFunction_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles tslFunction.MouseDown
         ' Dragging the label copies the term as an equation, "y = " followed by the current text.
-        Me.txtFunction.DoDragDrop("y = " & Me.txtFunction.Text, DragDropEffects.Copy)
+        ' The drag starts from the hosted text box, as Mono's ToolStripItem.DoDragDrop does nothing.
+        Me.txtFunction.TextBox.DoDragDrop("y = " & Me.txtFunction.Text, DragDropEffects.Copy)
     End Sub
 
     Private Sub tsbPrevTerm_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbPrevTerm.Click
@@ -524,7 +528,7 @@ Partial Public Class frmMain
     Private Sub tslDomain_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles tslDomain.MouseDown
 
         ' The selected domain is dragged as "D = " followed by its name.
-        txtFunction.DoDragDrop("D = " & DirectCast(tscDomain.SelectedItem, NumberSet).Name, DragDropEffects.Copy)
+        txtFunction.TextBox.DoDragDrop("D = " & DirectCast(tscDomain.SelectedItem, NumberSet).Name, DragDropEffects.Copy)
 
     End Sub
 

@@ -116,6 +116,8 @@ Public Class frmSets
 
     Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
         If lstSets.SelectedValue IsNot Nothing Then Sets.SetWorker.DomainSets.Remove(CType(lstSets.SelectedValue, Sets.NumberSet))
+        ' Forgets the removed item, so the rebind does not save it over the set now at its index.
+        OI = -1
         RefreshListBox()
     End Sub
 End Class

@@ -204,11 +204,12 @@ Class Plane
     End Sub
 
     Public Sub AddFunctionContent(ByVal fterm As String, ByVal d As NumberSet, ByVal c As Color)
-        Dim FC As New FunctionContent(fterm, d, c)
-        ' The item is added before drawing and removed again if drawing throws, so Contents only
-        ' keeps terms that could be drawn.
-        Me.Contents.Add(FC)
+        Dim FC As FunctionContent = Nothing
+        ' The item is added before drawing and removed again if parsing or drawing throws, so
+        ' Contents only keeps terms that could be drawn.
         Try
+            FC = New FunctionContent(fterm, d, c)
+            Me.Contents.Add(FC)
             Me.DrawFunction(FC.FunctionTerm, d, c)
         Catch ex As Exception
             frmMain.HandleDrawException(ex)
