@@ -11,6 +11,8 @@ Public Class StartTests
         UI.OnMain(Sub(F)
                       Expected = app.Resources.GetString("StdSets").Split(New String() {vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(L) L.Split("="c)(0)).ToArray()
                       Tabs = F.TabFrame.TabCount
+                      Assert.True(F.txtFunction.Bounds.Width >= F.txtFunction.Size.Width)
+                      Assert.Equal(Screen.PrimaryScreen.WorkingArea.Size, New Size(F.SelectedPlane.Width, F.SelectedPlane.Height))
                       Domains = F.tscDomain.Items.Cast(Of Object)().Select(Function(D) D.ToString()).ToArray()
                   End Sub)
         Assert.Equal(1, Tabs)

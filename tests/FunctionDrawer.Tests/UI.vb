@@ -76,12 +76,35 @@ Friend Module UI
     Friend Sub OnMain(ByVal Steps As Action(Of frmMain))
         Run(Sub()
                 app.GUI = New frmMain()
-                WithDialog(Of frmMain)(Sub() app.Main(New String() {}), Steps)
+                Try
+                    WithDialog(Of frmMain)(Sub() app.Main(New String() {}), Steps)
+                Finally
+                    app.GUI.Dispose()
+                End Try
             End Sub)
     End Sub
 
-    ''' <summary>The text of one of Mono's message boxes.</summary>
-    Friend Function MessageText(ByVal Box As Form) As String
-        Return CStr(Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box))
+    ''' <summary>
+    ''' A field that Windows Forms keeps to itself, such as the text of a message box
+    ''' ("msgbox_text") or the dialog behind a common dialog's form ("owner").
+    ''' </summary>
+    Friend Function Field(ByVal Obj As Object, ByVal Name As String) As Object
+        Dim T As Type = Obj.GetType()
+        Do Until T.GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) IsNot Nothing
+            T = T.BaseType
+        Loop
+        Return T.GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Obj)
+    End Function
+
+    ''' <summary>Whether the plane shows Colour within two pixels of the point (X, Y).</summary>
+    Friend Function Drawn(ByVal Plane As GUI.Plane, ByVal X As Double, ByVal Y As Double, ByVal Colour As Color) As Boolean
+        Dim Image As Bitmap = Plane.GetBitamp()
+        Dim At As Point = Plane.ToPoint(New GUI.COSPoint(X, Y))
+        For DX As Integer = -2 To 2
+            For DY As Integer = -2 To 2
+                If Image.GetPixel(At.X + DX, At.Y + DY).ToArgb() = Colour.ToArgb() Then Return True
+            Next
+        Next
+        Return False
     End Function
 End Module

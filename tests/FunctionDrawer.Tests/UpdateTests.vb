@@ -72,7 +72,7 @@ Public Class UpdateTests
         Dim Message As String = Nothing
         UI.OnMain(Sub(F)
                       Settings.UpdateURL = "http://127.0.0.1:" & FreePort() & "/"
-                      UI.WithDialog(Of Form)(Sub() F.tsmUpdate.PerformClick(), Sub(Box) Message = UI.MessageText(Box))
+                      UI.WithDialog(Of Form)(Sub() F.tsmUpdate.PerformClick(), Sub(Box) Message = CStr(UI.Field(Box, "msgbox_text")))
                   End Sub)
         Assert.Equal(app.Resources.GetString("NoInternet"), Message)
         Assert.False(IO.File.Exists(ArgumentsFile))
