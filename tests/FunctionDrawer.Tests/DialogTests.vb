@@ -87,7 +87,6 @@ Public Class DialogTests
 
     <Fact>
     Public Sub InfoBoxShowsTheProgramsTexts()
-        Dim Info As frmInfo = Nothing
         Dim Texts As String() = Nothing
         UI.OnMain(Sub(F)
                       UI.WithDialog(Of frmInfo)(Sub() F.tsmInfo.PerformClick(),

@@ -3,10 +3,6 @@ Imports FunctionDrawer.GUI
 
 ''' <summary>The jobs of the main window, each through its own control.</summary>
 Public Class MainWindowTests
-    Private Shared Sub PressEnter(ByVal F As frmMain)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.txtFunction.TextBox, {New KeyEventArgs(Keys.Enter)})
-    End Sub
-
     <Fact>
     Public Sub DrawButtonAndEnterDrawTheTermInTheChosenColour()
         UI.OnMain(Sub(F)
@@ -17,7 +13,7 @@ Public Class MainWindowTests
                       Assert.True(UI.Drawn(F.SelectedPlane, 2, 3, Color.Blue))
                       F.tsbColour.BackColor = Color.Green
                       F.txtFunction.Text = "sin(x)*2"
-                      PressEnter(F)
+                      UI.Raise(F.txtFunction.TextBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                       Assert.True(UI.Drawn(F.SelectedPlane, Math.PI / 2, 2, Color.Green))
                   End Sub)
     End Sub
@@ -133,7 +129,7 @@ Public Class MainWindowTests
                       Assert.Same(F.TabFrame.TabPages(1), F.SelectedTab)
                       Assert.Same(F.cmsPanel, F.SelectedTab.ContextMenuStrip)
                       Assert.Equal(New Point(F.HSB.Value, F.VSB.Value), F.SelectedTab.DisplayPosition)
-                      Dim Rename As Action = Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.SelectedTab, {EventArgs.Empty})
+                      Dim Rename As Action = Sub() UI.Raise(F.SelectedTab, "OnDoubleClick", EventArgs.Empty)
                       Dim Dialog As frmTab = UI.WithDialog(Of frmTab)(Rename,
                                                                       Sub(T)
                                                                           T.txtName.Text = "Second"
@@ -199,19 +195,20 @@ Public Class MainWindowTests
                       ' A real drag with the pointer, as a user makes it (xdotool drives the X server).
                       Process.Start("xdotool", String.Format("mousemove {0} {1} mousedown 1 sleep 0.3 mousemove {2} {3} sleep 0.3 mousemove {4} {5} sleep 0.3 mousemove {6} {7} sleep 0.3 mouseup 1",
                                                              From.X, From.Y, From.X + 20, From.Y + 20, Target.X - 5, Target.Y - 5, Target.X, Target.Y))
+                      ' The note's text starts at the drop point, so there is blue to its lower right only.
                       Dim At As Point = F.SelectedPlane.ToPoint(New COSPoint(2, 3))
-                      Dim Landed As Func(Of Boolean) = Function()
-                                                           Dim Image As Bitmap = F.SelectedPlane.GetBitamp()
-                                                           Return Enumerable.Range(0, 40).Any(Function(DX) Enumerable.Range(0, 15).Any(Function(DY) Image.GetPixel(At.X + DX, At.Y + DY).ToArgb() = Color.Blue.ToArgb()))
-                                                       End Function
+                      Dim BlueNear As Func(Of Integer, Integer, Boolean) =
+                          Function(FromX, FromY)
+                              Dim Image As Bitmap = F.SelectedPlane.GetBitamp()
+                              Return Enumerable.Range(0, 40).Any(Function(DX) Enumerable.Range(0, 15).Any(Function(DY) Image.GetPixel(FromX + DX, FromY + DY).ToArgb() = Color.Blue.ToArgb()))
+                          End Function
                       Dim Waited As Stopwatch = Stopwatch.StartNew()
-                      While Not Landed() AndAlso Waited.ElapsedMilliseconds < 10000
+                      While Not BlueNear(At.X, At.Y) AndAlso Waited.ElapsedMilliseconds < 10000
                           Application.DoEvents()
                           Threading.Thread.Sleep(20)
                       End While
-                      Assert.True(Landed())
-                      Dim Image2 As Bitmap = F.SelectedPlane.GetBitamp()
-                      Assert.False(Enumerable.Range(1, 40).Any(Function(D) Image2.GetPixel(At.X - D, At.Y - D).ToArgb() = Color.Blue.ToArgb()))
+                      Assert.True(BlueNear(At.X, At.Y))
+                      Assert.False(BlueNear(At.X - 41, At.Y - 16))
                   End Sub)
     End Sub
 
@@ -220,7 +217,7 @@ Public Class MainWindowTests
         UI.OnMain(Sub(F)
                       Dim Tab As DrawTab = F.SelectedTab
                       Dim Client As Point = F.SelectedPlane.ToPoint(New COSPoint(1, 2)) - New Size(Tab.DisplayPosition)
-                      GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tab, {New MouseEventArgs(MouseButtons.None, 0, Client.X, Client.Y, 0)})
+                      UI.Raise(Tab, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, Client.X, Client.Y, 0))
                       Assert.Equal("X = 1 (0.318π)     Y = 2", F.StatusLabel.Text)
                       Assert.Equal(app.Resources.GetString("CMHint"), F.tslQuickInfo.Text)
                       Assert.Equal(F.SelectedPlane.GetColourAt(Client.X + Tab.DisplayPosition.X, Client.Y + Tab.DisplayPosition.Y), F.lblTerm.BackColor)

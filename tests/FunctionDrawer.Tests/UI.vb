@@ -96,6 +96,11 @@ Friend Module UI
         Return T.GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Obj)
     End Function
 
+    ''' <summary>Raises a control's event as Windows Forms does, through its On... method.</summary>
+    Friend Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal Args As EventArgs)
+        GetType(Control).GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {Args})
+    End Sub
+
     ''' <summary>Whether the plane shows Colour within two pixels of the point (X, Y).</summary>
     Friend Function Drawn(ByVal Plane As GUI.Plane, ByVal X As Double, ByVal Y As Double, ByVal Colour As Color) As Boolean
         Dim Image As Bitmap = Plane.GetBitamp()
