@@ -34,7 +34,7 @@ Public Class UpdateTests
         Dim Server As New Net.HttpListener()
         Server.Prefixes.Add("http://127.0.0.1:" & Port & "/")
         Server.Start()
-        Dim Serving As Threading.Tasks.Task = Threading.Tasks.Task.Run(
+        Threading.Tasks.Task.Run(
             Sub()
                 While Server.IsListening
                     Try
