@@ -513,8 +513,10 @@ Partial Public Class frmMain
 
     Private Sub SetupResControls()
 
+        ' Read first: txtHRes's TextChanged stores both boxes into the tab.
+        Dim VResolution As Integer = SelectedTab.VResolution
         Me.txtHRes.Text = CStr(SelectedTab.HResolution)
-        Me.txtVRes.Text = CStr(SelectedTab.VResolution)
+        Me.txtVRes.Text = CStr(VResolution)
 
     End Sub
 

@@ -112,6 +112,22 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub EachTabKeepsItsOwnResolution()
+        UI.OnMain(Sub(F)
+                      F.txtHRes.Text = "100"
+                      F.txtVRes.Text = "25"
+                      F.tsmNewTab.PerformClick()
+                      Assert.Equal({"50", "50"}, {F.txtHRes.Text, F.txtVRes.Text})
+                      F.txtVRes.Text = "80"
+                      F.TabFrame.SelectedIndex = 0
+                      Assert.Equal({"100", "25"}, {F.txtHRes.Text, F.txtVRes.Text})
+                      Assert.Equal(25, F.SelectedTab.VResolution)
+                      F.TabFrame.SelectedIndex = 1
+                      Assert.Equal({"50", "80"}, {F.txtHRes.Text, F.txtVRes.Text})
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub GridButtonTurnsTheGridOff()
         UI.OnMain(Sub(F)
                       Assert.True(UI.Drawn(F.SelectedPlane, 1, -0.5, Settings.GridPen.Color))
