@@ -41,8 +41,10 @@ Public Class frmSets
         ' Format is name=baseIndex|range|excluded; "New set=0|]~;0[&[0;~[|" gives name "New set",
         ' index 0, range "]~;0[&[0;~[" and no exclusions.
         txtString.Text = txtName.Text + "=" + cboBaseSet.SelectedIndex.ToString + "|" + txtValueRange.Text + "|" + txtExcluded.Text
+        ' Only a valid text form is stored and listed; the guard keeps the rebind from reloading
+        ' the fields being typed in.
+        If PropsCorrect() Then RefreshListBox()
         GUIWorking = False
-        RefreshListBox()
     End Sub
 
     Private Function PropsCorrect() As Boolean

@@ -47,6 +47,31 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub DomainFieldsTypedKeyByKeyEndInTheTypedSet()
+        Dim Stored As String = Nothing
+        UI.OnMain(Sub(F)
+                      UI.WithDialog(Of frmSets)(Sub() F.tsbEditDomains.PerformClick(),
+                                                Sub(D)
+                                                    D.btnAdd.PerformClick()
+                                                    D.lstSets.SelectedIndex = D.lstSets.Items.Count - 1
+                                                    D.txtValueRange.Text = ""
+                                                    ' One TextChanged a character, as typing gives.
+                                                    For Each C As Char In "[1;3]"
+                                                        D.txtValueRange.Text &= C
+                                                    Next
+                                                    For Each C As Char In "2;2.5"
+                                                        D.txtExcluded.Text &= C
+                                                    Next
+                                                    Assert.Equal("New set=0|[1;3]|2;2.5", D.txtString.Text)
+                                                    D.btnClose.PerformClick()
+                                                End Sub)
+                      Stored = SetWorker.DomainSets.Last().ConvertToString()
+                      SetWorker.DomainSets.RemoveAt(SetWorker.DomainSets.Count - 1)
+                  End Sub)
+        Assert.Equal("New set=0|[1;3]|2;2.5", Stored)
+    End Sub
+
+    <Fact>
     Public Sub SettingsDialogChangesResetsAndKeepsTheSettings()
         Dim SettingsFile As String = IO.Path.Combine(Application.StartupPath, "settings.txt")
         UI.OnMain(Sub(F)
