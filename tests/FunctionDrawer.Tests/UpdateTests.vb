@@ -17,9 +17,12 @@ Public Class UpdateTests
         For I As Integer = 1 To 200
             If IO.File.Exists(ArgumentsFile) Then
                 Try
+                    ' A file read while the stand-in still writes it is read again.
                     ReportedArguments = IO.File.ReadAllLines(ArgumentsFile)
-                    IO.File.Delete(ArgumentsFile)
-                    If ReportedArguments.Length = 6 Then Exit Function
+                    If ReportedArguments.Length = 6 Then
+                        IO.File.Delete(ArgumentsFile)
+                        Exit Function
+                    End If
                 Catch ex As IO.IOException
                 End Try
             End If
@@ -41,6 +44,8 @@ Public Class UpdateTests
                         Dim C As Net.HttpListenerContext = Server.GetContext()
                         Dim Body As Byte() = Text.Encoding.ASCII.GetBytes(If(C.Request.Url.AbsolutePath = "/version.txt", "99.1" & vbLf, ""))
                         If Body.Length = 0 Then C.Response.StatusCode = 404
+                        ' A kept connection can be dropped just as the next check reuses it.
+                        C.Response.KeepAlive = False
                         C.Response.OutputStream.Write(Body, 0, Body.Length)
                         C.Response.Close()
                     Catch ex As Exception
