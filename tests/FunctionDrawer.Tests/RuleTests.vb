@@ -72,6 +72,8 @@ Public Class RuleTests
     Public Sub SetFileSkipsCommentsAndBrokenLinesAndIsWrittenBack()
         UI.Run(Sub()
                    Dim SetFile As String = IO.Path.Combine(app.StartupPath, "Sets.dat")
+                   ' Creates the file as a start does, when no test has yet.
+                   SetWorker.ReadSetFile()
                    Dim Kept As String = IO.File.ReadAllText(SetFile)
                    Try
                        IO.File.WriteAllLines(SetFile, {"# a comment=0|]~;~[|", "Broken=0|[0;", "Half=0|[0;~[|"})
