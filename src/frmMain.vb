@@ -19,6 +19,8 @@ Partial Public Class frmMain
 
     Friend ReadOnly Property SelectedPlane() As Plane
         Get
+            ' Nothing once the last tab is closed.
+            If Me.SelectedTab Is Nothing Then Return Nothing
             Return Me.SelectedTab.Plane
         End Get
     End Property
@@ -146,7 +148,9 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub tsmClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                 Handles tsmClose.Click
-        ' Disposing a control also removes it from its parent, so the tab leaves TabFrame.
+        ' Disposing a control also removes it from its parent, so the tab leaves TabFrame. The
+        ' tab frame's menu still opens once the last tab is closed.
+        If SelectedTab Is Nothing Then Exit Sub
         SelectedTab.Dispose()
     End Sub
 
@@ -155,9 +159,10 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub tsmProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmProperties.Click
 
-
+        If SelectedTab Is Nothing Then Exit Sub
         Dim f As New frmTab
         f.ShowDialog(My.Resources.PropertiesOf & Me.SelectedTab.Text, Me.SelectedTab)
+        f.Dispose()
         ' Berechnet die Scroll Bars neu.
         SetupScrollControls()
 
@@ -174,7 +179,7 @@ Partial Public Class frmMain
         cd.ShowDialog()
 
         Me.tsbColour.BackColor = cd.Color
-        Me.SelectedTab.Refresh()
+        If Me.SelectedTab IsNot Nothing Then Me.SelectedTab.Refresh()
 
     End Sub
 
@@ -184,7 +189,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub cmsPanel_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs) Handles cmsPanel.Closed
 
-        SelectedTab.Refresh()
+        If SelectedTab IsNot Nothing Then SelectedTab.Refresh()
     End Sub
 
     ''' <summary>
@@ -257,6 +262,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub tsmSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmSave.Click
 
+        If SelectedTab Is Nothing Then Exit Sub
         Dim sfd As New SaveFileDialog
 
         sfd.Filter = My.Resources.PNGImageFile & "|*.png|All files|*.*"
@@ -276,6 +282,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub tsmClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmClear.Click
 
+        If SelectedTab Is Nothing Then Exit Sub
         Me.SelectedPlane.Reset()
         Me.SelectedTab.Refresh()
 
@@ -297,6 +304,7 @@ Partial Public Class frmMain
 
         Dim frmInfo As New frmInfo
         frmInfo.ShowDialog()
+        frmInfo.Dispose()
 
     End Sub
 
@@ -347,6 +355,7 @@ Partial Public Class frmMain
     ''' Setzt die Anzeigeposition nach den ScrollValues
     ''' </summary>
     Private Sub ScrollValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VSB.ValueChanged, HSB.ValueChanged
+        If SelectedTab Is Nothing Then Exit Sub
         Me.SelectedTab.DisplayPosition = New Point(HSB.Value, VSB.Value)
     End Sub
 
@@ -391,6 +400,7 @@ Partial Public Class frmMain
 
     Private Sub tsbDraw_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbDraw.Click
 
+        If SelectedTab Is Nothing Then Exit Sub
         ' Spaces are stripped only for drawing, and the history keeps the text as typed.
         SelectedPlane.AddFunctionContent(txtFunction.Text.Replace(" ", ""), CType(tscDomain.SelectedItem, NumberSet), SelectedDrawColor)
 
@@ -474,33 +484,34 @@ Partial Public Class frmMain
 
         ' An empty box or a value below 1 becomes "1", and above 10000 the value is capped at
         ' 10000. Each write raises TextChanged again, but the nested call then finds a valid
-        ' value.
-        If Me.txtHRes.Text = "" OrElse CInt(txtHRes.Text) < 1 Then
+        ' value. Val reads pasted text too: its leading number, or 0.
+        If Me.txtHRes.Text = "" OrElse Val(txtHRes.Text) < 1 Then
 
             Me.txtHRes.Text = "1"
 
         End If
 
-        If CInt(txtHRes.Text) > 10000 Then txtHRes.Text = CStr(10000)
+        If Val(txtHRes.Text) > 10000 Then txtHRes.Text = CStr(10000)
 
         ' Round-tripping through CInt drops leading zeros, e.g. "007" becomes "7".
-        txtHRes.Text = CStr(CInt(txtHRes.Text))
+        txtHRes.Text = CStr(CInt(Val(txtHRes.Text)))
 
-        If Me.txtVRes.Text = "" OrElse CInt(txtVRes.Text) < 1 Then
+        If Me.txtVRes.Text = "" OrElse Val(txtVRes.Text) < 1 Then
 
             Me.txtVRes.Text = "1"
 
         End If
 
-        If CInt(txtVRes.Text) > 10000 Then txtVRes.Text = CStr(10000)
+        If Val(txtVRes.Text) > 10000 Then txtVRes.Text = CStr(10000)
+        txtVRes.Text = CStr(CInt(Val(txtVRes.Text)))
 
     End Sub
 
     Private Sub ResolutionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtVRes.TextChanged, txtHRes.TextChanged
 
         ' CorrectResolution and the writes below need a selected tab and loaded controls, which
-        ' only exist once init is True.
-        If Not Me.init Then Exit Sub
+        ' only exist once init is True and while a tab is left.
+        If Not Me.init OrElse SelectedTab Is Nothing Then Exit Sub
 
         CorrectResolution()
 
@@ -522,6 +533,7 @@ Partial Public Class frmMain
 
     Private Sub tsmUndo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmUndo.Click
 
+        If SelectedTab Is Nothing Then Exit Sub
         SelectedTab.Plane.Undo()
         SelectedTab.Refresh()
 
@@ -536,7 +548,7 @@ Partial Public Class frmMain
 
     Private Sub tsbGrid_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tsbGrid.CheckedChanged
 
-        If Not Me.init Then Exit Sub
+        If Not Me.init OrElse SelectedTab Is Nothing Then Exit Sub
 
         Me.SelectedPlane.DrawGrid = Me.tsbGrid.Checked
         Me.SelectedTab.Refresh()
@@ -546,6 +558,7 @@ Partial Public Class frmMain
 
         Dim fSettign As New frmSettings
         fSettign.ShowDialog()
+        fSettign.Dispose()
 
     End Sub
 

@@ -8,10 +8,10 @@ Friend Class frmTab
         ET = EditedTab
         Me.Text = Caption
         txtName.Text = ET.Text
-        nudHeight.Minimum = My.Computer.Screen.WorkingArea.Height
-        nudWidth.Minimum = My.Computer.Screen.WorkingArea.Width
-        ' Throws if the plane is smaller than the screen's working area or larger than the
-        ' maximum.
+        ' A plane made on a smaller screen keeps its own size as the minimum.
+        nudHeight.Minimum = Math.Min(My.Computer.Screen.WorkingArea.Height, ET.Plane.Height)
+        nudWidth.Minimum = Math.Min(My.Computer.Screen.WorkingArea.Width, ET.Plane.Width)
+        ' Throws if the plane is larger than the maximum.
         nudHeight.Value = ET.Plane.Height
         nudWidth.Value = ET.Plane.Width
         Return MyBase.ShowDialog()

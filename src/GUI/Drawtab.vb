@@ -56,15 +56,16 @@ Class DrawTab
 
     ''' <summary>
     ''' Pairs with the Cursor.Hide in MouseEnter so the pointer is not left hidden after the tab
-    ''' closes.
+    ''' closes. Once the pointer has left, MouseLeave has shown it already.
     ''' </summary>
     Private Sub DrawTab_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        Cursor.Show()
+        If Me.MF And Settings.DrawCross Then Cursor.Show()
     End Sub
 
     Private Sub DrawTab_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.DoubleClick
         Dim F As frmTab = New frmTab
         F.ShowDialog(My.Resources.PropertiesOf & Me.Text, Me)
+        F.Dispose()
     End Sub
 
     Private Sub DrawTab_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
@@ -109,9 +110,10 @@ Class DrawTab
 
     Private Sub DrawTab_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         Me.P.DisplayQuickInfo("CMHint")
-        ' Client coordinates are shifted into the bitmap, and GetPixel needs the result to lie
-        ' inside the bitmap.
-        Me.P.lblTerm.BackColor = Me.DP.GetColourAt(e.X + Me._DisplayPosition.X, e.Y + Me._DisplayPosition.Y)
+        ' Client coordinates are shifted into the bitmap. GetPixel needs the result to lie inside
+        ' the bitmap, which a drag past the tab's edge leaves.
+        If New Rectangle(0, 0, Me.DP.Width, Me.DP.Height).Contains(e.X + Me._DisplayPosition.X, e.Y + Me._DisplayPosition.Y) Then _
+            Me.P.lblTerm.BackColor = Me.DP.GetColourAt(e.X + Me._DisplayPosition.X, e.Y + Me._DisplayPosition.Y)
         With Me.ClientToCOS(e.X, e.Y)
             ' Also shows X as a multiple of π rounded to three places, so X = 1.5708 shows "0.5π".
             Me.P.StatusLabel.Text = "X = " & .X & " (" & Math.Round(.X / Math.PI, 3) & "π)     " & _

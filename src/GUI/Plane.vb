@@ -106,7 +106,9 @@ Class Plane
                             ' A segment is drawn only when the previous column also lies in the
                             ' domain. Otherwise a single pixel marks the point, so gaps in the
                             ' domain stay open.
-                            Me.Buffer.DrawLine(New Pen(Colour), XO, YO, X, YN)
+                            Using LinePen As New Pen(Colour)
+                                Me.Buffer.DrawLine(LinePen, XO, YO, X, YN)
+                            End Using
                         ElseIf (YN > 0 And YN < Me.BufferI.Height) And X < Me.BufferI.Width Then
                             ' SetPixel needs X < Width, which the last sampled column does not
                             ' meet.
@@ -147,8 +149,9 @@ Class Plane
                         Me.DrawFunction(.FunctionTerm, .Domain, .Colour)
                     Catch ex As FunctionException
                         ' A term that cannot be drawn is dropped from Contents, so later rebuilds
-                        ' no longer try it.
+                        ' no longer try it. The next item has moved into its place.
                         Me.Contents.Remove(c)
+                        I -= 1
                         frmMain.HandleDrawException(ex)
                     End Try
                 End With
@@ -159,8 +162,9 @@ Class Plane
     End Sub
 
     Private Sub DrawString(ByVal s As String, ByVal c As Color, ByVal p As Point)
-        Dim pen As Pen = New Pen(c)
-        Me.Buffer.DrawString(s, ContentFont, pen.Brush, p)
+        Using pen As Pen = New Pen(c), PenBrush As Brush = pen.Brush
+            Me.Buffer.DrawString(s, ContentFont, PenBrush, p)
+        End Using
     End Sub
 
     Public Function ToPoint(ByVal COS As COSPoint) As Point
@@ -214,6 +218,8 @@ Class Plane
         Catch ex As Exception
             frmMain.HandleDrawException(ex)
             Me.Contents.Remove(FC)
+            ' Rebuilt without the part of the graph drawn before the failure.
+            Me.Invalid = True
         End Try
     End Sub
 
@@ -290,6 +296,7 @@ Class Plane
     End Sub
 
     Public Sub Initialize(ByVal Height As Integer, ByVal Width As Integer)
+        If Not Me.Buffer Is Nothing Then Me.Buffer.Dispose()
         If Not Me.BufferI Is Nothing Then Me.BufferI.Dispose()
         Me.BufferI = New Bitmap(Width, Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Me.Buffer = Graphics.FromImage(Me.BufferI)
@@ -298,6 +305,8 @@ Class Plane
         Me.X0 = Me.BufferI.Width / 2
         Me.Y0 = Me.BufferI.Height / 2
         Me.DrawCOSystem()
+        ' Graphs and notes already held are drawn again at the next DrawToGraphics.
+        Me.Invalid = True
     End Sub
 
     Public Sub DrawToGraphics(ByVal Target As Graphics, ByVal X As Integer, _

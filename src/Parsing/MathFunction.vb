@@ -58,9 +58,9 @@ Class MathFunction
             End Select
         Next
 
-        ' source still ends with the closing bracket of the call. With no top-level ";" the last
-        ' character is cut, so "x+1)" gives "x+1".
-        If LI = 0 Then Result.Add(source.Substring(0, source.Length - 1)) 'nur einen Parameter gefunden
+        ' source still ends with the closing bracket of the call, which the last parameter leaves
+        ' out, so "x+1)" gives "x+1".
+        Result.Add(source.Substring(LI, source.Length - 1 - LI))
 
         Return Result.ToArray
     End Function

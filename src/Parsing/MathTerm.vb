@@ -188,6 +188,9 @@ Friend Class MathTerm
                                 Exit For
                             End If
                         Next
+                        ' A character that no branch takes, such as a stray ")", would otherwise be
+                        ' read again and again.
+                        If pname = "" Then Throw New FormatException(TermString)
                         ' Names are lower-cased, so a dictionary with the default comparer has to
                         ' hold lower-case keys for them to be found.
                         Me.AddOperand(New MathParameter(pname.ToLower))

@@ -119,7 +119,7 @@ Public Structure NumberSet
         ' Excluded values win over every range and are matched by exact equality.
         If Me.exv.Contains(Value) Then Return False
         ' For Z and N a value must be whole, and N also rejects negatives.
-        If Value <> CInt(Value) AndAlso (Me.b = BaseSet.Z Or Me.b = BaseSet.N) Then Return False
+        If Value <> Math.Round(Value) AndAlso (Me.b = BaseSet.Z Or Me.b = BaseSet.N) Then Return False
         If Value < 0 AndAlso Me.b = BaseSet.N Then Return False
 
         ' The ranges form a union, and a value in none of them returns False.

@@ -98,12 +98,12 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ResolutionIsKeptWithin1And10000()
         UI.OnMain(Sub(F)
-                      For Each Entry As String() In {({"", "1"}), ({"0", "1"}), ({"20000", "10000"}), ({"007", "7"})}
+                      For Each Entry As String() In {({"", "1"}), ({"0", "1"}), ({"20000", "10000"}), ({"007", "7"}), ({"abc", "1"}), ({"99999999999", "10000"})}
                           F.txtHRes.Text = Entry(0)
                           Assert.Equal(Entry(1), F.txtHRes.Text)
                           Assert.Equal(CInt(Entry(1)), F.SelectedTab.HResolution)
                       Next
-                      For Each Entry As String() In {({"", "1"}), ({"0", "1"}), ({"20000", "10000"})}
+                      For Each Entry As String() In {({"", "1"}), ({"0", "1"}), ({"20000", "10000"}), ({"12abc", "12"})}
                           F.txtVRes.Text = Entry(0)
                           Assert.Equal(Entry(1), F.txtVRes.Text)
                           Assert.Equal(CInt(Entry(1)), F.SelectedTab.VResolution)
@@ -153,8 +153,11 @@ Public Class MainWindowTests
                                                                       End Sub)
                       Assert.Equal(app.Resources.GetString("PropertiesOf") & app.Resources.GetString("StandardTabText"), Dialog.Text)
                       Assert.Equal("Second", F.SelectedTab.Text)
+                      ' A plane made on a smaller screen than this one.
+                      F.SelectedTab.Plane = New Plane(F.SelectedPlane.Height - 1, F.SelectedPlane.Width - 1)
                       UI.WithDialog(Of frmTab)(Sub() F.tsmProperties.PerformClick(),
                                                Sub(T)
+                                                   Assert.Equal(F.SelectedPlane.Height, CInt(T.nudHeight.Value))
                                                    T.txtName.Text = "Cancelled"
                                                    T.btnCancel.PerformClick()
                                                End Sub)
@@ -162,6 +165,15 @@ Public Class MainWindowTests
                       F.tsmClose.PerformClick()
                       Assert.Equal(1, F.TabFrame.TabCount)
                       Assert.Equal(app.Resources.GetString("StandardTabText"), F.SelectedTab.Text)
+                      ' Once the last tab is closed, its menu still opens and the tab's commands do nothing.
+                      F.tsmClose.PerformClick()
+                      F.cmsPanel.Show(F.TabFrame, Point.Empty)
+                      For Each Command As ToolStripItem In {F.tsmClose, F.tsmClear, F.tsmUndo, F.tsmProperties, F.tsbDraw, F.tsbGrid}
+                          Command.PerformClick()
+                      Next
+                      F.txtHRes.Text = "20"
+                      F.HSB.Value += 50
+                      Assert.Equal(0, F.TabFrame.TabCount)
                   End Sub)
     End Sub
 
@@ -237,6 +249,10 @@ Public Class MainWindowTests
                       Assert.Equal("X = 1 (0.318π)     Y = 2", F.StatusLabel.Text)
                       Assert.Equal(app.Resources.GetString("CMHint"), F.tslQuickInfo.Text)
                       Assert.Equal(F.SelectedPlane.GetColourAt(Client.X + Tab.DisplayPosition.X, Client.Y + Tab.DisplayPosition.Y), F.lblTerm.BackColor)
+                      ' A drag past the tab's edge leaves the plane's bitmap.
+                      Dim Outside As Point = New Point(F.SelectedPlane.Width, 0) - New Size(Tab.DisplayPosition)
+                      UI.Raise(Tab, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, Outside.X, Outside.Y, 0))
+                      Assert.StartsWith("X = " & F.SelectedPlane.ToCOS(New Point(F.SelectedPlane.Width, 0)).X & " ", F.StatusLabel.Text)
                   End Sub)
     End Sub
 

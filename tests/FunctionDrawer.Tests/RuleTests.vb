@@ -33,6 +33,13 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub StrayCharacterEndsTheParse()
+        ' A parse that never ends would hold the test, so it runs beside it for a few seconds.
+        Dim Parse As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub() Assert.Throws(Of FormatException)(Function() New MathTerm("x)")))
+        Assert.True(Parse.Wait(5000))
+    End Sub
+
+    <Fact>
     Public Sub NumberSetTextFormIsReadAndWrittenBack()
         Dim Text As String = "Some=1|[-3;3]&]5;~[|0;2"
         Dim S As New NumberSet(Text)
@@ -45,6 +52,7 @@ Public Class RuleTests
     <InlineData("R=0|]~;~[|", -2.5, True)>
     <InlineData("Z=1|]~;~[|", -2, True)>
     <InlineData("Z=1|]~;~[|", -2.5, False)>
+    <InlineData("Z=1|]~;~[|", 3000000000.0, True)>
     <InlineData("N=2|]~;~[|", 3, True)>
     <InlineData("N=2|]~;~[|", -3, False)>
     <InlineData("Open=0|]0;1]|", 0, False)>
