@@ -248,6 +248,8 @@ Class Plane
         Me.Buffer.DrawLine(Settings.COSPen, 0, Me.Y0, Me.BufferI.Width, Me.Y0)
 
         Dim BL, BR, TL, TR, XDL, YDL, LS As Integer
+        ' Pen.Brush makes a new brush each time, so the labels share one.
+        Dim LabelBrush As Brush = Settings.COSPen.Brush
 
         'X
         LS = Me.GetLabelSpace(Me.hres)
@@ -266,8 +268,8 @@ Class Plane
 
             ' Labels read (X - X0) / hres. With LS = hres = 50 the first tick shows "1" and its
             ' mirror "-1".
-            Me.Buffer.DrawString(CStr((X - Me.X0) / Me.hres), SystemFonts.DefaultFont, Settings.COSPen.Brush, X - 5, Me.Y0 + 7)
-            Me.Buffer.DrawString(CStr((X - Me.X0) / -Me.hres), SystemFonts.DefaultFont, Settings.COSPen.Brush, XDL - 5, Me.Y0 + 7)
+            Me.Buffer.DrawString(CStr((X - Me.X0) / Me.hres), SystemFonts.DefaultFont, LabelBrush, X - 5, Me.Y0 + 7)
+            Me.Buffer.DrawString(CStr((X - Me.X0) / -Me.hres), SystemFonts.DefaultFont, LabelBrush, XDL - 5, Me.Y0 + 7)
 
         Next
 
@@ -290,9 +292,10 @@ Class Plane
             Me.Buffer.DrawLine(Settings.COSPen, TR, YDL, BR, YDL)
 
             'Zahlen an Y-Achse
-            Me.Buffer.DrawString(CStr((Y - Me.Y0) / Me.vres), SystemFonts.DefaultFont, Settings.COSPen.Brush, Me.X0 + 7, YDL - 5)
-            Me.Buffer.DrawString(CStr((Y - Me.Y0) / -Me.vres), SystemFonts.DefaultFont, Settings.COSPen.Brush, Me.X0 + 7, Y - 5)
+            Me.Buffer.DrawString(CStr((Y - Me.Y0) / Me.vres), SystemFonts.DefaultFont, LabelBrush, Me.X0 + 7, YDL - 5)
+            Me.Buffer.DrawString(CStr((Y - Me.Y0) / -Me.vres), SystemFonts.DefaultFont, LabelBrush, Me.X0 + 7, Y - 5)
         Next
+        LabelBrush.Dispose()
     End Sub
 
     Public Sub Initialize(ByVal Height As Integer, ByVal Width As Integer)
