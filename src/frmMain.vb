@@ -271,7 +271,7 @@ Partial Public Class frmMain
 
         If sfd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
 
-            Me.SelectedPlane.GetBitamp.Save(sfd.FileName, ImageFormat.Png)
+            Me.SelectedPlane.GetBitmap.Save(sfd.FileName, ImageFormat.Png)
 
         End If
 

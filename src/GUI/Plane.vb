@@ -178,7 +178,7 @@ Class Plane
         Return New COSPoint((Point.X - Me.X0) / Me.hres, (Point.Y - Me.Y0) / -Me.vres)
     End Function
 
-    Public Function GetBitamp() As Bitmap
+    Public Function GetBitmap() As Bitmap
         ' The caller receives its own copy, unaffected by later drawing into the buffer.
         Return DirectCast(Me.BufferI.Clone, Bitmap)
     End Function

@@ -227,7 +227,7 @@ Public Class MainWindowTests
                       Dim At As Point = F.SelectedPlane.ToPoint(New COSPoint(2, 3))
                       Dim BlueNear As Func(Of Integer, Integer, Boolean) =
                           Function(FromX, FromY)
-                              Dim Image As Bitmap = F.SelectedPlane.GetBitamp()
+                              Dim Image As Bitmap = F.SelectedPlane.GetBitmap()
                               Return Enumerable.Range(0, 40).Any(Function(DX) Enumerable.Range(0, 15).Any(Function(DY) Image.GetPixel(FromX + DX, FromY + DY).ToArgb() = Color.Blue.ToArgb()))
                           End Function
                       Dim Waited As Stopwatch = Stopwatch.StartNew()

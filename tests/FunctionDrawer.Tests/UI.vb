@@ -103,7 +103,7 @@ Friend Module UI
 
     ''' <summary>Whether the plane shows Colour within two pixels of the point (X, Y).</summary>
     Friend Function Drawn(ByVal Plane As GUI.Plane, ByVal X As Double, ByVal Y As Double, ByVal Colour As Color) As Boolean
-        Dim Image As Bitmap = Plane.GetBitamp()
+        Dim Image As Bitmap = Plane.GetBitmap()
         Dim At As Point = Plane.ToPoint(New GUI.COSPoint(X, Y))
         For DX As Integer = -2 To 2
             For DY As Integer = -2 To 2
