@@ -204,7 +204,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Druckt das aktuelle Tab aus.
     ''' </summary>
-    Private Sub tsmPrint_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmPrint.Click
+    Private Sub tsmPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmPrint.Click
         Dim pd As New PrintDialog
         ' One PrintDocument serves page setup, preview and printing, so page settings chosen in
         ' one apply to the others.
@@ -556,9 +556,9 @@ Partial Public Class frmMain
 
     Private Sub tsmSettings_Click(sender As Object, e As EventArgs) Handles tsmSettings.Click
 
-        Dim fSettign As New frmSettings
-        fSettign.ShowDialog()
-        fSettign.Dispose()
+        Dim fSettings As New frmSettings
+        fSettings.ShowDialog()
+        fSettings.Dispose()
 
     End Sub
 
