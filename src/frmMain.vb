@@ -93,7 +93,7 @@ Partial Public Class frmMain
         ' Dadurch wird ein neues Dropdown erstellt das auf diesem Array basiert.
         Me.tscDomain.ComboBox.DataSource = SetWorker.DomainSets
         ' Füge ein neues Tab hinzu.
-        NewTab(50)
+        NewTab(app.StandardUnit)
         ' Berechne wie groß die Scroll Bars sein müssen.
         SetupScrollControls()
 
@@ -135,7 +135,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub tsmNewTab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmNewTab.Click
 
-        NewTab(50)
+        NewTab(app.StandardUnit)
         ' Selecting the new tab first makes SelectedTab refer to it before the context menu is
         ' attached.
         Me.TabFrame.SelectedIndex = Me.TabFrame.TabCount - 1

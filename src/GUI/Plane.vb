@@ -31,8 +31,8 @@ Class Plane
             Me.Invalid = True
         End Set
     End Property
-    Private vres As Integer = 50
-    Private hres As Integer = 50
+    Private vres As Integer = app.StandardUnit
+    Private hres As Integer = app.StandardUnit
 
     ''' <summary>
     ''' Legt die horizontale Auflösung fest (Pixel pro Einheit)
