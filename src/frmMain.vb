@@ -491,7 +491,7 @@ Partial Public Class frmMain
 
         End If
 
-        If Val(txtHRes.Text) > 10000 Then txtHRes.Text = CStr(10000)
+        If Val(txtHRes.Text) > 10000 Then txtHRes.Text = "10000"
 
         ' Round-tripping through CInt drops leading zeros, e.g. "007" becomes "7".
         txtHRes.Text = CStr(CInt(Val(txtHRes.Text)))
@@ -502,7 +502,7 @@ Partial Public Class frmMain
 
         End If
 
-        If Val(txtVRes.Text) > 10000 Then txtVRes.Text = CStr(10000)
+        If Val(txtVRes.Text) > 10000 Then txtVRes.Text = "10000"
         txtVRes.Text = CStr(CInt(Val(txtVRes.Text)))
 
     End Sub
