@@ -1,7 +1,7 @@
 Imports System.Media
 Public Class frmSets
     Dim GUIWorking As Boolean = False
-    Dim ExcludeChars As List(Of String) = New List(Of String)({vbBack, "0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ";", Application.CurrentCulture.NumberFormat.NegativeSign, Application.CurrentCulture.NumberFormat.NumberDecimalSeparator})
+    Dim ExcludedValueChars As List(Of String) = New List(Of String)({vbBack, "0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ";", Application.CurrentCulture.NumberFormat.NegativeSign, Application.CurrentCulture.NumberFormat.NumberDecimalSeparator})
     Dim AdditionalRangeChars As List(Of String) = New List(Of String)({"[", "]", "~", "&"})
 #Region "Опции GUI"
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
@@ -21,11 +21,11 @@ Public Class frmSets
 
     Private Sub txtExcluded_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtExcluded.KeyPress
         ' vbBack is listed so Backspace still works.
-        e.Handled = Not ExcludeChars.Contains(e.KeyChar.ToString)
+        e.Handled = Not ExcludedValueChars.Contains(e.KeyChar.ToString)
     End Sub
 
     Private Sub txtValueRange_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtValueRange.KeyPress
-        e.Handled = Not (ExcludeChars.Contains(e.KeyChar.ToString) Or AdditionalRangeChars.Contains(e.KeyChar.ToString))
+        e.Handled = Not (ExcludedValueChars.Contains(e.KeyChar.ToString) Or AdditionalRangeChars.Contains(e.KeyChar.ToString))
     End Sub
 
     Private Sub txtName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtName.KeyPress
@@ -48,13 +48,13 @@ Public Class frmSets
     End Sub
 
     Private Function PropsCorrect() As Boolean
-        Dim tmp As Boolean = Sets.NumberSet.TryParse(txtString.Text)
-        If tmp Then
+        Dim Valid As Boolean = Sets.NumberSet.TryParse(txtString.Text)
+        If Valid Then
             txtString.ForeColor = Color.Green
         Else
             txtString.ForeColor = Color.Red
         End If
-        Return tmp
+        Return Valid
     End Function
 
     Private Sub txtString_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtString.TextChanged
@@ -67,14 +67,13 @@ Public Class frmSets
         Try
             txtName.Text = s.Substring(0, s.IndexOf("="c))
 
-            Dim tmp As String = s.Substring(s.IndexOf("="c) + 1)
-            Dim ArrStr() As String = tmp.Split("|"c)
-            Dim counter As Integer = CInt(ArrStr(0))
+            Dim ArrStr() As String = s.Substring(s.IndexOf("="c) + 1).Split("|"c)
+            Dim BaseIndex As Integer = CInt(ArrStr(0))
             ' Clamped to 0..2, the three cboBaseSet items.
-            If counter < 0 Then counter = 0
-            If counter > 2 Then counter = 2
+            If BaseIndex < 0 Then BaseIndex = 0
+            If BaseIndex > 2 Then BaseIndex = 2
 
-            cboBaseSet.SelectedIndex = counter
+            cboBaseSet.SelectedIndex = BaseIndex
             txtValueRange.Text = ArrStr(1)
             txtExcluded.Text = ArrStr(2)
         Catch
