@@ -34,7 +34,7 @@ Class MathFunction
         Return False
     End Function
 
-    Private Shared Function DividerParameters(ByVal source As String) As String()
+    Private Shared Function SplitParameters(ByVal source As String) As String()
         Dim Result As New List(Of String)
         Dim C As Char
         Dim LI As Integer 'der letzte index, ab dem eine neue Funktion beginnt
@@ -65,21 +65,21 @@ Class MathFunction
         Return Result.ToArray
     End Function
     Public Sub New(ByVal Source As String)
-        Dim s, tmp As String
+        Dim s, Name As String
         ' The name is everything before the first "(", so "sin(x*2)" gives "sin".
-        tmp = Source.Substring(0, Source.IndexOf("("))
+        Name = Source.Substring(0, Source.IndexOf("("))
         'Funktionsname festlegen
-        If tmp = "sin" Then Me.fn = Parsing.FunctionName.sin _
-    Else If tmp = "cos" Then Me.fn = Parsing.FunctionName.cos _
-    Else If tmp = "tan" Then Me.fn = Parsing.FunctionName.tan _
-    Else If tmp = "asin" Then Me.fn = Parsing.FunctionName.asin _
-    Else If tmp = "acos" Then Me.fn = Parsing.FunctionName.acos _
-    Else If tmp = "atan" Then Me.fn = Parsing.FunctionName.atan _
-    Else If tmp = "log" Then Me.fn = Parsing.FunctionName.log
+        If Name = "sin" Then Me.fn = Parsing.FunctionName.sin _
+    Else If Name = "cos" Then Me.fn = Parsing.FunctionName.cos _
+    Else If Name = "tan" Then Me.fn = Parsing.FunctionName.tan _
+    Else If Name = "asin" Then Me.fn = Parsing.FunctionName.asin _
+    Else If Name = "acos" Then Me.fn = Parsing.FunctionName.acos _
+    Else If Name = "atan" Then Me.fn = Parsing.FunctionName.atan _
+    Else If Name = "log" Then Me.fn = Parsing.FunctionName.log
 
         ' Passes the text after the first "(" with the closing bracket included, so "sin(x*2)"
         ' passes "x*2)".
-        For Each s In DividerParameters(Source.Substring(Source.IndexOf("(") + 1, Source.Length - Source.IndexOf("(") - 1))
+        For Each s In SplitParameters(Source.Substring(Source.IndexOf("(") + 1, Source.Length - Source.IndexOf("(") - 1))
             Me.p.Add(New MathTerm(s))
         Next
 
