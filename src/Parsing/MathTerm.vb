@@ -115,11 +115,10 @@ Friend Class MathTerm
     ''' </summary>
     Public Sub New(ByVal TermString As String)
         Dim CurrentChar As Char
-        Dim ts As String = TermString
 
-        For i As Integer = 0 To ts.Length - 1
+        For i As Integer = 0 To TermString.Length - 1
 
-            CurrentChar = ts(i)
+            CurrentChar = TermString(i)
 
             If CurrentChar = " "c Then
                 Continue For
@@ -131,8 +130,8 @@ Friend Class MathTerm
                     ' The position is relative to the substring. For "2*(a+b)" at i = 2 it is 4,
                     ' the inner text is "a+b", and i becomes 6, so the loop resumes after the
                     ' closing bracket.
-                    Dim ClosingBracketPos As Integer = MathTerm.GetBracketEnd(ts.Substring(i), 0)
-                    Me.AddOperand(New MathTerm(ts.Substring(i + 1, ClosingBracketPos - 1)))
+                    Dim ClosingBracketPos As Integer = MathTerm.GetBracketEnd(TermString.Substring(i), 0)
+                    Me.AddOperand(New MathTerm(TermString.Substring(i + 1, ClosingBracketPos - 1)))
                     i = ClosingBracketPos + i
 
                 Case Else
@@ -150,8 +149,8 @@ Friend Class MathTerm
 
                         Dim Value As String = ""
                         Dim j As Integer
-                        For j = i To ts.Length - 1
-                            Dim c As Char = ts(j)
+                        For j = i To TermString.Length - 1
+                            Dim c As Char = TermString(j)
 
                             ' Only the invariant separator "." counts here, which matches the
                             ' invariant parse in MathValue.
@@ -167,20 +166,20 @@ Friend Class MathTerm
                         i = j - 1
                         Me.AddOperand(New MathValue(Value))
 
-                    ElseIf MathFunction.StartsWithFunctionName(ts.Substring(i)) Then
+                    ElseIf MathFunction.StartsWithFunctionName(TermString.Substring(i)) Then
 
                         ' The function text runs through the bracket that closes its argument list
                         ' and is passed on whole, name included.
-                        Dim LastBracket As Integer = MathTerm.GetBracketEnd(ts.Substring(i), 0)
+                        Dim LastBracket As Integer = MathTerm.GetBracketEnd(TermString.Substring(i), 0)
 
-                        Me.AddOperand(New MathFunction(ts.Substring(i, LastBracket + 1)))
+                        Me.AddOperand(New MathFunction(TermString.Substring(i, LastBracket + 1)))
                         i = LastBracket + i
 
                     Else 'parameter
                         Dim pname As String = ""
                         Dim j As Integer
-                        For j = i To ts.Length - 1
-                            Dim c As Char = ts(j)
+                        For j = i To TermString.Length - 1
+                            Dim c As Char = TermString(j)
 
                             If Char.IsLetter(c) Then
                                 pname &= c
