@@ -36,7 +36,7 @@ Public Structure NumberSet
         Dim Ranges(), s() As String
         Dim RangeStart, RangeEnd As Double
         Dim RS, RE As String
-        Dim D1 As Integer
+        Dim SeparatorIndex As Integer
 
         Try
             s = Source.Split("="c)
@@ -51,11 +51,11 @@ Public Structure NumberSet
             'Ranges in List(Of ValueRange) umwandeln
             Me.ra = New List(Of ValueRange)
             For I As Integer = 0 To Ranges.Length - 1
-                D1 = Ranges(I).IndexOf(";"c)
+                SeparatorIndex = Ranges(I).IndexOf(";"c)
                 ' RS is the text between the opening bracket and ";", and RE is the text between
                 ' ";" and the closing bracket.
-                RS = Ranges(I).Substring(1, D1 - 1)
-                RE = Ranges(I).Substring(D1 + 1, (Ranges(I).Length - 2) - D1)
+                RS = Ranges(I).Substring(1, SeparatorIndex - 1)
+                RE = Ranges(I).Substring(SeparatorIndex + 1, (Ranges(I).Length - 2) - SeparatorIndex)
 
                 If RS = "~" Then RangeStart = Double.NegativeInfinity _
             Else RangeStart = CDbl(RS)
@@ -133,12 +133,9 @@ Public Structure NumberSet
     ''' The lists are copied because copying the structure alone would share them with the original.
     ''' </summary>
     Public Function Clone() As Object Implements System.ICloneable.Clone
-        Dim Result As NumberSet
-        Result = New NumberSet(Me.na, Me.b, _
-                               New List(Of ValueRange)(Me.ra), _
-                               New List(Of Double)(Me.exv))
-
-        Return Result
+        Return New NumberSet(Me.na, Me.b, _
+                             New List(Of ValueRange)(Me.ra), _
+                             New List(Of Double)(Me.exv))
     End Function
 End Structure
 End Namespace
