@@ -231,16 +231,16 @@ Class Plane
     End Sub
 
     Private Function GetLabelSpace(ByVal Resolution As Integer) As Integer
-        Dim Temp As Double
+        Dim Units As Double
         ' Pixel distance between labels. Resolution 5 gives 25 units (125 px), 17 gives 5 units
         ' (85 px), 20 or 50 give 1 unit (the resolution itself), and 500 gives 0.2 units (100 px).
-        Temp = CInt(Math.Truncate((20 - Resolution) / 3) * 5)
-        If Temp < 2 And Resolution > 499 Then
-            Temp = Math.Round(100 / Resolution, 2)
-        ElseIf Temp < 2 Then
-            Temp = 1
+        Units = Math.Truncate((20 - Resolution) / 3) * 5
+        If Units < 2 And Resolution > 499 Then
+            Units = Math.Round(100 / Resolution, 2)
+        ElseIf Units < 2 Then
+            Units = 1
         End If
-        Return CType(Temp * Resolution, Integer)
+        Return CType(Units * Resolution, Integer)
     End Function
 
     Private Sub DrawCOSystem()
