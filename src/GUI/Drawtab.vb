@@ -21,7 +21,6 @@ Class DrawTab
         Me.VResolution = Resolution
     End Sub
 
-#Region " new "
     Private OX, OY As Integer
 
     ''' <summary>
@@ -41,9 +40,7 @@ Class DrawTab
         End Set
     End Property
     Private _DisplayPosition As Point
-    Private MF As Boolean
-
-#End Region
+    Private MouseInside As Boolean
 
     Public Property Plane() As Plane
         Get
@@ -59,7 +56,7 @@ Class DrawTab
     ''' closes. Once the pointer has left, MouseLeave has shown it already.
     ''' </summary>
     Private Sub DrawTab_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        If Me.MF And Settings.DrawCross Then Cursor.Show()
+        If Me.MouseInside And Settings.DrawCross Then Cursor.Show()
     End Sub
 
     Private Sub DrawTab_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.DoubleClick
@@ -93,12 +90,12 @@ Class DrawTab
 
     Private Sub DrawTab_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles Me.MouseEnter
         If Settings.DrawCross Then Cursor.Hide()
-        Me.MF = True
+        Me.MouseInside = True
     End Sub
 
     Private Sub DrawTab_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
         ' Cleared before invalidating so the following paint leaves the cross out.
-        Me.MF = False
+        Me.MouseInside = False
         If Settings.DrawCross Then Me.InvalidateCross() : Cursor.Show()
     End Sub
 
@@ -158,7 +155,7 @@ Class DrawTab
                                             e.ClipRectangle.Width, _
                                             e.ClipRectangle.Height))
         End If
-        If Settings.DrawCross And Me.MF Then
+        If Settings.DrawCross And Me.MouseInside Then
             e.Graphics.DrawLine(Settings.CrossPen, 0, Me.OY, Me.Width, Me.OY)
             e.Graphics.DrawLine(Settings.CrossPen, Me.OX, 0, Me.OX, Me.Height)
         End If
