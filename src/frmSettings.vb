@@ -29,7 +29,7 @@ Public Class frmSettings
         GUIW = False
     End Sub
 
-    Private Sub btnGridColour_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub ColourButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) _
             Handles btnGridColour.Click, btnCOSColour.Click, btnCCross.Click
         ' One handler serves all three colour buttons; the sender decides which pen is replaced.
         Dim ButtonToAct As Button = sender
