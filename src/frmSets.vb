@@ -5,9 +5,7 @@ Public Class frmSets
     Dim AdditionalRangeChars As List(Of String) = New List(Of String)({"[", "]", "~", "&"})
 #Region "Опции GUI"
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        Dim DL As List(Of Sets.NumberSet) = Sets.SetWorker.DomainSets
-        Dim NS As New Sets.NumberSet("New set=0|]~;0[&[0;~[|")
-        DL.Add(NS)
+        Sets.SetWorker.DomainSets.Add(New Sets.NumberSet("New set=0|]~;0[&[0;~[|"))
         RefreshListBox()
     End Sub
 
