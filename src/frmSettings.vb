@@ -3,21 +3,21 @@ Public Class frmSettings
     ''' Starts True so CheckedChanged events raised while the form fills its controls do not write
     ''' back to Settings.
     ''' </summary>
-    Private GUIW As Boolean = True 'GUI working
+    Private GUIWorking As Boolean = True
 
     'Setting the grid options
     Private Sub chkCCross_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkCCross.CheckedChanged
-        If Not GUIW Then Settings.DrawCross = chkCCross.Checked
+        If Not GUIWorking Then Settings.DrawCross = chkCCross.Checked
     End Sub
     Private Sub chkRndCol_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkRndCol.CheckedChanged
-        If Not GUIW Then Settings.RandomColour = chkRndCol.Checked
+        If Not GUIWorking Then Settings.RandomColour = chkRndCol.Checked
     End Sub
 
     'Display current settings
     Private Sub RefreshControlStates()
         ' Set before loading the controls so the grid-option handlers skip their writes; cleared
         ' at the end so user clicks are saved.
-        GUIW = True
+        GUIWorking = True
         chkCCross.Checked = Settings.DrawCross
         chkRndCol.Checked = Settings.RandomColour
         chkAutoUpdate.Checked = Settings.AutoUpdate
@@ -26,7 +26,7 @@ Public Class frmSettings
         btnCCross.BackColor = Settings.CrossPen.Color
         btnCOSColour.BackColor = Settings.COSPen.Color
         btnGridColour.BackColor = Settings.GridPen.Color
-        GUIW = False
+        GUIWorking = False
     End Sub
 
     Private Sub ColourButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) _
